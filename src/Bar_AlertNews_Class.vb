@@ -1,0 +1,3 @@
+Public Class Bar_AlertNews_Class
+
+End Class

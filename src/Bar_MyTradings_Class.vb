@@ -1,0 +1,3 @@
+Public Class Bar_MyTradings_Class
+
+End Class
