@@ -57,6 +57,13 @@ Partial Public Class Level2ByPriceClass
     Public Property Shares As Long
     Public Property TotalOrders As Integer
     Public Property TimeStamp As Long
+
+    ''' <summary>
+    ''' Orders by Price, lower first, so List.Sort arranges a book by price.
+    ''' </summary>
+    Public Function CompareTo(other As Level2ByPriceClass) As Integer Implements IComparable(Of Level2ByPriceClass).CompareTo
+        Return Price.CompareTo(other.Price)
+    End Function
 End Class
 
 <System.Serializable>
@@ -70,6 +77,13 @@ Partial Public Class Level2OrderClass
     Public Property OrderTimeStamp As Long
     Public Property OrderID As String = ""
     Public Property OrderLastChgTimeStamp As Long
+
+    ''' <summary>
+    ''' Orders by Price, lower first, as Level2ByPriceClass does.
+    ''' </summary>
+    Public Function CompareTo(other As Level2OrderClass) As Integer Implements IComparable(Of Level2OrderClass).CompareTo
+        Return Price.CompareTo(other.Price)
+    End Function
 End Class
 
 <System.Serializable()>
