@@ -13,7 +13,8 @@ Public Class CtrlAccountInfo
         pi.SetValue(dgv, setting, Nothing)
     End Sub
     ''' <summary>
-    ''' This stays 0 until the first cell click.
+    ''' The row of the last mouse press on either grid, read by the Buy and Sell menu handlers. It
+    ''' stays 0 until the first press, and a header press makes it negative.
     ''' </summary>
     Private RowClicked As Integer
     Public _oldSortOrder As SortOrder
@@ -104,6 +105,7 @@ Public Class CtrlAccountInfo
 
         If CurrentDgv.CurrentRow IsNot Nothing Then
             Dim CurrentRow As DataGridViewRow = CurrentDgv.CurrentRow
+            PlaceCurrentRowOrder("Modify", CurrentRow)
         End If
 
 
@@ -112,7 +114,7 @@ Public Class CtrlAccountInfo
     Private Sub dgvOrderStatus_CellMouseClick(sender As Object, e As DataGridViewCellMouseEventArgs) _
         Handles dgvOrderStatus.CellMouseClick
         Dim CurrentRow As DataGridViewRow
-        ' The Buy and Sell menu handlers read this index. A negative value means a header click.
+        ' A negative value means a header click.
         RowClicked = e.RowIndex
         Dim xColumn As Integer = e.ColumnIndex
 
@@ -127,7 +129,7 @@ Public Class CtrlAccountInfo
             CurrentRow = dgvOrderStatus.CurrentRow
 
             If dgvOrderStatus.Columns(e.ColumnIndex).Name = "ColModify" Then
-
+                PlaceCurrentRowOrder("Modify", CurrentRow)
             ElseIf dgvOrderStatus.Columns(e.ColumnIndex).Name = "ColCancel" Then
                 CancelCurrentRowOrder(CurrentRow)
             End If
@@ -137,17 +139,20 @@ ExitSub:
 
     End Sub
 
-    ''' <summary>
-    ''' This builds a comma-joined cancel message in a fixed field order. Listeners of PlaceOrder
-    ''' rely on that order. ExChange and SubExChange are not read from the row.
-    ''' </summary>
     Public Sub CancelCurrentRowOrder(ByRef CurrentRow As DataGridViewRow)
-        Dim ToPlaceOrderStr As String = "", comma As String = ","
+        PlaceCurrentRowOrder("Cancel", CurrentRow)
+    End Sub
+
+    ''' <summary>
+    ''' This reads the order of an order grid row and hands it on with PlaceType "Cancel" or
+    ''' "Modify". ExChange and SubExChange are not read from the row.
+    ''' </summary>
+    Private Sub PlaceCurrentRowOrder(PlaceType As String, ByRef CurrentRow As DataGridViewRow)
         Dim Order As New Class_Order
 
         With CurrentRow
 
-            Order.PlaceType = "Cancel" ' action will pass to account gateway and get corralated gateway based on .AccountName
+            Order.PlaceType = PlaceType ' action will pass to account gateway and get corralated gateway based on .AccountName
             ' Every cell read with .Value.ToString must hold a value, or the conversion throws.
             Order.AccountName = .Cells("ColOrderAccountName").Value.ToString
             Order.OrderIdBroker = .Cells("ColOrderId").Value.ToString
@@ -169,6 +174,15 @@ ExitSub:
 
         End With
 
+        RaisePlaceOrder(Order)
+    End Sub
+
+    ''' <summary>
+    ''' This builds a comma-joined order message in a fixed field order. Listeners of PlaceOrder
+    ''' rely on that order.
+    ''' </summary>
+    Private Sub RaisePlaceOrder(Order As Class_Order)
+        Dim ToPlaceOrderStr As String = "", comma As String = ","
 
         With Order
 
@@ -196,10 +210,10 @@ ExitSub:
 
         Dim PLValue As Single
 
-        Dim strPL As String = DgvHolding.Rows(e.RowIndex).Cells("ColPL").Value
+        Dim strPL As String = DgvHolding.Rows(e.RowIndex).Cells("ColPL").Value & ""
         ' "$" and "," are stripped so Val can read the number. For example, "$-1,234.50" becomes
-        ' "-1234.50", which is -1234.5 and shows red. Text with no leading number reads as 0 and
-        ' keeps the default colour.
+        ' "-1234.50", which is -1234.5 and shows red. Text with no leading number, or a value not
+        ' set yet (blank, read as ""), reads as 0 and keeps the default colour.
         strPL = strPL.Replace("$", "").Replace(",", "")
         PLValue = Val(strPL)
 
@@ -211,7 +225,7 @@ ExitSub:
             DgvHolding.Rows(e.RowIndex).Cells("ColPL").Style.ForeColor = DgvHolding.RowsDefaultCellStyle.ForeColor
         End If
 
-        strPL = DgvHolding.Rows(e.RowIndex).Cells("ColPLPerShare").Value
+        strPL = DgvHolding.Rows(e.RowIndex).Cells("ColPLPerShare").Value & ""
         strPL = strPL.Replace("$", "").Replace(",", "")
         PLValue = Val(strPL)
 
@@ -334,6 +348,7 @@ ExitSub:
     Private Sub DgvHolding_CellMouseDown(sender As Object, e As DataGridViewCellMouseEventArgs) _
         Handles dgvOrderStatus.CellMouseDown, DgvHolding.CellMouseDown
 
+        RowClicked = e.RowIndex
         ' Only a left press on a data row arms a drag. Header presses have a row index of -1.
         If e.RowIndex >= 0 Then
             If e.Button = MouseButtons.Left Then
@@ -384,8 +399,27 @@ ExitSub:
     End Sub
 
 
+    ''' <summary>
+    ''' Asks the quantity of a new order for a holdings row, the row's quantity as the default. An
+    ''' empty, zero or cancelled answer places nothing.
+    ''' </summary>
     Public Sub GetNewOrderInfo(NewOrderAction As String, ByRef CurrentRow As DataGridViewRow, NewOrderWindowLeft As Long, NewOrderWindowTop As Long)
         Dim Qty As Single
+        Dim Order As New Class_Order With {.PlaceType = "New", .OrderAction = NewOrderAction}
+
+        With CurrentRow
+            Order.AccountName = .Cells("ColAccountName").Value & ""
+            Order.Symbol = (.Cells("ColSymbol").Value & "").Trim
+            Order.ExChange = .Cells("ColExChange").Value & ""
+            Order.OrderPrice = .Cells("ColPrice").Value & ""
+            Qty = Val(InputBox(NewOrderAction & " " & Order.Symbol & ", quantity:", "New order",
+                               .Cells("ColQty").Value & "", NewOrderWindowLeft, NewOrderWindowTop))
+        End With
+        If Qty = 0 Then Exit Sub
+
+        Order.QtyOrder = Qty
+        Order.QtyRemain = Qty
+        RaisePlaceOrder(Order)
     End Sub
 
 
