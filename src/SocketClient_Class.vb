@@ -74,6 +74,9 @@ Public Class SocketClient_Class
             myThread_Rcv = New Threading.Thread(AddressOf ReciveRTMsg)
             myThread_Rcv.IsBackground = True
             myThread_Rcv.Start(ClientSocket)
+            myThread_Send = New Threading.Thread(AddressOf Send_Msg)
+            myThread_Send.IsBackground = True
+            myThread_Send.Start()
             Threading.Thread.Sleep(1000)
             RaiseEvent ServerSocketConnected("ServerConnected")
             IsFirstTimeConnect = False

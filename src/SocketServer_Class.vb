@@ -67,6 +67,7 @@ Public Class SocketServer_Class
                 socketData.IsConnected = True
 
                 Me.stateList.Add(user_Host, socketData)
+                RaiseEvent ClientConnected(user_Host, Me.LinkedClientNum)
 
                 RcvThread.IsBackground = True
                 RcvThread.Start(socketData)

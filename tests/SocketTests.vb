@@ -1,0 +1,199 @@
+Imports System.Collections.Concurrent
+Imports System.IO
+Imports System.IO.Compression
+Imports System.Net
+Imports System.Net.Sockets
+Imports System.Text
+Imports System.Threading
+
+''' <summary>
+''' What the client and the servers hand on through their events, read with bounded waits.
+''' </summary>
+Friend Module SocketTestHelp
+    Friend Function FreePort() As Integer
+        Dim Probe As New TcpListener(IPAddress.Loopback, 0)
+        Probe.Start()
+        FreePort = CType(Probe.LocalEndpoint, IPEndPoint).Port
+        Probe.Stop()
+    End Function
+
+    Friend Function NextOf(Queue As BlockingCollection(Of String)) As String
+        Dim Item As String = Nothing
+        Assert.True(Queue.TryTake(Item, 3000), "nothing arrived in 3 s")
+        Return Item
+    End Function
+
+    Friend Function Unzip(Base64 As String) As String
+        Using gz As New GZipStream(New MemoryStream(Convert.FromBase64String(Base64)), CompressionMode.Decompress),
+              Reader As New StreamReader(gz, Encoding.UTF8)
+            Return Reader.ReadToEnd()
+        End Using
+    End Function
+
+    Friend Function Connect(Port As Integer, Got As BlockingCollection(Of String)) As SocketClient_Class
+        Dim Client As New SocketClient_Class With {.IpServer = "127.0.0.1", .PortServer = Port}
+        AddHandler Client.GotMsg, Sub(Msg) Got.Add(Msg)
+        Client.ConnectToServer()
+        Assert.True(Client.IsConnected)
+        Return Client
+    End Function
+
+    Friend Sub Close(Client As SocketClient_Class)
+        Client.DoExit = True
+        Client.CloseSockets()
+    End Sub
+End Module
+
+Public Class SocketClientTests
+    <Fact>
+    Public Sub GotMsgFiresOnceForEachCompleteMessage()
+        Dim Listener As New TcpListener(IPAddress.Loopback, FreePort())
+        Listener.Start()
+        Dim Got As New BlockingCollection(Of String)
+        Dim Client As SocketClient_Class = Connect(CType(Listener.LocalEndpoint, IPEndPoint).Port, Got)
+        Using Peer As Socket = Listener.AcceptSocket()
+            Peer.Send(Encoding.UTF8.GetBytes("0,split in"))
+            Thread.Sleep(200)
+            Assert.Equal(0, Got.Count)
+            Peer.Send(Encoding.UTF8.GetBytes(" two<EOF Msg>0,a<EOF Msg>0,b<EOF Msg>0,c"))
+            Assert.Equal({"0,split in two", "0,a", "0,b"}, {NextOf(Got), NextOf(Got), NextOf(Got)})
+            Thread.Sleep(200)
+            Assert.Equal(0, Got.Count)
+        End Using
+        Close(Client)
+        Listener.Stop()
+    End Sub
+
+    <Fact>
+    Public Sub SocketErrorIsRaisedOncePerConnection()
+        Dim Listener As New TcpListener(IPAddress.Loopback, FreePort())
+        Listener.Start()
+        Dim Errors As New BlockingCollection(Of String)
+        Dim Client As New SocketClient_Class With {.IpServer = "127.0.0.1", .PortServer = CType(Listener.LocalEndpoint, IPEndPoint).Port}
+        AddHandler Client.SocketError, Sub(Msg) Errors.Add(Msg)
+        For Connection As Integer = 1 To 2
+            Client.ConnectToServer()
+            Dim Peer As Socket = Listener.AcceptSocket()
+            Peer.LingerState = New LingerOption(True, 0)
+            Peer.Close()
+            NextOf(Errors)
+            Client.SendMsgToServer("after the reset")
+            Client.ProcessSocketError("again")
+            Thread.Sleep(200)
+            Assert.Equal(0, Errors.Count)
+            Client.CloseSockets()
+        Next
+        Listener.Stop()
+    End Sub
+End Class
+
+''' <summary>SocketServer_Class: a thread per client.</summary>
+Public Class SocketServerThreadTests
+    Private ReadOnly Server As New SocketServer_Class With {.MyIp = IPAddress.Loopback, .MyPort = FreePort(), .MyHostName = "svr"}
+    Private ReadOnly Events As New BlockingCollection(Of String)
+    Private ReadOnly Got As New BlockingCollection(Of String)
+
+    Public Sub New()
+        AddHandler Server.ClientConnected, Sub(Host, Num) Events.Add("connected " & Num)
+        AddHandler Server.ClientDisconnected, Sub(Host, Num) Events.Add("disconnected " & Num)
+        AddHandler Server.GetMessage, Sub(Msg) Events.Add(Msg)
+        Server.StartListen()
+    End Sub
+
+    <Fact>
+    Public Sub ClientAndServerTalkBothWays()
+        Dim Client As SocketClient_Class = Connect(Server.MyPort, Got)
+        Assert.Equal("connected 1", NextOf(Events))
+        Dim Host As String = Server.stateList.Keys.Cast(Of String).Single()
+        Client.SendMsgToServer("hello")
+        Assert.Equal(Host & "||hello", NextOf(Events))
+        Client.MsgQ_Send.Add("queued")
+        Assert.Equal(Host & "||queued", NextOf(Events))
+
+        Server.SendMsgToClient(Host, "hi")
+        Assert.Equal("0,hi", NextOf(Got))
+        Dim LongText As String = String.Join(" ", Enumerable.Repeat("a long quote line", 20))
+        Server.SendMsgToAllClient(LongText)
+        Dim Long1 As String = NextOf(Got)
+        Assert.StartsWith("1,", Long1)
+        Assert.Equal(LongText, Unzip(Long1.Substring(2)))
+
+        Client.CloseSockets()
+        Assert.Equal(Host & "||Exit", NextOf(Events))
+        Assert.Equal("disconnected 0", NextOf(Events))
+    End Sub
+
+    <Fact>
+    Public Sub CloseAllSocketsEndsEveryClientsLink()
+        Dim Client As SocketClient_Class = Connect(Server.MyPort, Got)
+        Assert.Equal("connected 1", NextOf(Events))
+        Server.CloseAllSockets()
+        Assert.Equal("disconnected 0", NextOf(Events))
+        Assert.Empty(Server.stateList)
+        Close(Client)
+    End Sub
+End Class
+
+''' <summary>SocketServerClass: asynchronous.</summary>
+Public Class SocketServerAsyncTests
+    Private ReadOnly Server As New SocketServerClass With {.MyIp = IPAddress.Loopback, .MyPort = FreePort(), .MyHostName = "svr"}
+    Private ReadOnly Events As New BlockingCollection(Of String)
+    Private ReadOnly Got As New BlockingCollection(Of String)
+
+    Public Sub New()
+        AddHandler Server.ClientConnected, Sub(Host As String, ByRef Sock As Socket, Num As Integer) Events.Add("connected " & Num)
+        AddHandler Server.ClientDisconnected, Sub(Host, Num) Events.Add("disconnected " & Num)
+        AddHandler Server.GetMessage, Sub(Msg) Events.Add(Msg)
+        Server.StartListen()
+    End Sub
+
+    <Fact>
+    Public Sub ClientAndServerTalkBothWays()
+        Dim Client As SocketClient_Class = Connect(Server.MyPort, Got)
+        Assert.Equal("connected 1", NextOf(Events))
+        Dim Host As String = Server.stateList.Keys.Cast(Of String).Single()
+        Client.SendMsgToServer("hello")
+        Assert.Equal(Host & "||hello", NextOf(Events))
+
+        Server.SendMsgToClient(Host, "hi")
+        Assert.Equal("0,hi", NextOf(Got))
+        Dim LongText As String = String.Join(" ", Enumerable.Repeat("a long quote line", 20))
+        Server.SendMsgToAllClient(LongText)
+        Dim Long1 As String = NextOf(Got)
+        Assert.StartsWith("1,", Long1)
+        Assert.Equal(LongText, Unzip(Long1.Substring(2)))
+
+        Client.CloseSockets()
+        Assert.Equal(Host & "||Exit", NextOf(Events))
+        Assert.Equal("disconnected 0", NextOf(Events))
+    End Sub
+
+    <Fact>
+    Public Sub HandleSendingDeliversToTheNamedUser()
+        Dim Client As SocketClient_Class = Connect(Server.MyPort, Got)
+        NextOf(Events)
+        Dim Host As String = Server.stateList.Keys.Cast(Of String).Single()
+        Dim Sender As New Thread(AddressOf Server.HandleSending) With {.IsBackground = True}
+        Sender.Start()
+        Server.msgQ_Send.Add("nobody:1^^^^^^lost")
+        Server.msgQ_Send.Add(Host & "^^^^^^quote ABC")
+        Assert.Equal("0,quote ABC", NextOf(Got))
+        Sender.Abort()
+        Close(Client)
+    End Sub
+
+    <Fact>
+    Public Sub RemoveAndCloseAllEndTheClientsLinks()
+        Dim First As SocketClient_Class = Connect(Server.MyPort, Got)
+        Dim Second As SocketClient_Class = Connect(Server.MyPort, Got)
+        NextOf(Events)
+        NextOf(Events)
+        Dim Hosts As String() = Server.stateList.Keys.Cast(Of String).ToArray()
+        Server.RemoveClientSocket(Hosts(0))
+        Assert.Equal({Hosts(1)}, Server.stateList.Keys.Cast(Of String))
+        Server.CloseAllSockets()
+        Assert.Empty(Server.stateList)
+        Close(First)
+        Close(Second)
+    End Sub
+End Class
