@@ -29,6 +29,10 @@ Public Class SecurityClass
         L2_P = New Level2DataClass_ByPrice
         BrokerExList = New List(Of BrokerExClass)
         PropertyList = New List(Of MiningPropertyClass)
+        HoldingList = New MySortableBindingList(Of Class_Holding)
+        OrderList = New MySortableBindingList(Of Class_Order)
+        ExcOrderList = New List(Of ExcOrderClass)(100)
+        RecentNewsList = New List(Of NewsClass)
         ' Level 2 subscriptions do not survive a reload, so the flags are cleared to match the
         ' fresh, empty books.
         L2Active_ByOrder = False
