@@ -38,6 +38,32 @@ Friend Module SocketTestHelp
         Return Client
     End Function
 
+    ''' <summary>
+    ''' The client against a server (either class) in both directions: messages to the server, direct
+    ''' and queued; a short and a long one back; "Exit" and the disconnect when the client closes.
+    ''' </summary>
+    Friend Sub TalkBothWays(Server As Object, Events As BlockingCollection(Of String), Got As BlockingCollection(Of String))
+        Dim Client As SocketClient_Class = Connect(Server.MyPort, Got)
+        Assert.Equal("connected 1", NextOf(Events))
+        Dim Host As String = CType(Server.stateList, Hashtable).Keys.Cast(Of String).Single()
+        Client.SendMsgToServer("hello")
+        Assert.Equal(Host & "||hello", NextOf(Events))
+        Client.MsgQ_Send.Add("queued")
+        Assert.Equal(Host & "||queued", NextOf(Events))
+
+        Server.SendMsgToClient(Host, "hi")
+        Assert.Equal("0,hi", NextOf(Got))
+        Dim LongText As String = String.Join(" ", Enumerable.Repeat("a long quote line", 20))
+        Server.SendMsgToAllClient(LongText)
+        Dim Long1 As String = NextOf(Got)
+        Assert.StartsWith("1,", Long1)
+        Assert.Equal(LongText, Unzip(Long1.Substring(2)))
+
+        Client.CloseSockets()
+        Assert.Equal(Host & "||Exit", NextOf(Events))
+        Assert.Equal("disconnected 0", NextOf(Events))
+    End Sub
+
     Friend Sub Close(Client As SocketClient_Class)
         Client.DoExit = True
         Client.CloseSockets()
@@ -102,25 +128,7 @@ Public Class SocketServerThreadTests
 
     <Fact>
     Public Sub ClientAndServerTalkBothWays()
-        Dim Client As SocketClient_Class = Connect(Server.MyPort, Got)
-        Assert.Equal("connected 1", NextOf(Events))
-        Dim Host As String = Server.stateList.Keys.Cast(Of String).Single()
-        Client.SendMsgToServer("hello")
-        Assert.Equal(Host & "||hello", NextOf(Events))
-        Client.MsgQ_Send.Add("queued")
-        Assert.Equal(Host & "||queued", NextOf(Events))
-
-        Server.SendMsgToClient(Host, "hi")
-        Assert.Equal("0,hi", NextOf(Got))
-        Dim LongText As String = String.Join(" ", Enumerable.Repeat("a long quote line", 20))
-        Server.SendMsgToAllClient(LongText)
-        Dim Long1 As String = NextOf(Got)
-        Assert.StartsWith("1,", Long1)
-        Assert.Equal(LongText, Unzip(Long1.Substring(2)))
-
-        Client.CloseSockets()
-        Assert.Equal(Host & "||Exit", NextOf(Events))
-        Assert.Equal("disconnected 0", NextOf(Events))
+        TalkBothWays(Server, Events, Got)
     End Sub
 
     <Fact>
@@ -149,23 +157,7 @@ Public Class SocketServerAsyncTests
 
     <Fact>
     Public Sub ClientAndServerTalkBothWays()
-        Dim Client As SocketClient_Class = Connect(Server.MyPort, Got)
-        Assert.Equal("connected 1", NextOf(Events))
-        Dim Host As String = Server.stateList.Keys.Cast(Of String).Single()
-        Client.SendMsgToServer("hello")
-        Assert.Equal(Host & "||hello", NextOf(Events))
-
-        Server.SendMsgToClient(Host, "hi")
-        Assert.Equal("0,hi", NextOf(Got))
-        Dim LongText As String = String.Join(" ", Enumerable.Repeat("a long quote line", 20))
-        Server.SendMsgToAllClient(LongText)
-        Dim Long1 As String = NextOf(Got)
-        Assert.StartsWith("1,", Long1)
-        Assert.Equal(LongText, Unzip(Long1.Substring(2)))
-
-        Client.CloseSockets()
-        Assert.Equal(Host & "||Exit", NextOf(Events))
-        Assert.Equal("disconnected 0", NextOf(Events))
+        TalkBothWays(Server, Events, Got)
     End Sub
 
     <Fact>
