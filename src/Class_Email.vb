@@ -11,6 +11,7 @@ Public Class Class_Email
         If Not arrFROM.Length > 1 Then MsgBox("Invalid email!") : Exit Sub
         With E_mail()
             .From = New MailAddress(Email_From)
+            .To.Clear()
             .To.Add(Email_To)
             .Subject = Email_Subject
             .IsBodyHtml = IsBodyHtml

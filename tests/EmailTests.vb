@@ -14,15 +14,17 @@ Public Class EmailTests
         ServicePointManager.ServerCertificateValidationCallback =
             Function(s, Cert, Chain, Errors) Cert.GetCertHashString() = StandIn.Certificate.GetCertHashString()
         Try
-            Dim From As String = "desk.alerts@gmail.com", Pswd As String = "pw1", [To] As String = "trader@example.com", Body As String = "ABC broke 1.25"
-            Call New Class_Email().SendEmail(From, Pswd, [To], "Alert ABC", Body, False)
-            From = "night.desk@Hotmail.COM" : Body = "XYZ halted"
-            Call New Class_Email().SendEmail(From, Pswd, [To], "Alert XYZ", Body, False)
+            ' One Class_Email sends both: the second message goes to its own recipient alone.
+            Dim Kept As New Class_Email()
+            Dim From As String = "desk.alerts@gmail.com", Pswd As String = "pw1", [To] As String = "first@example.org", Body As String = "ABC broke 1.25"
+            Kept.SendEmail(From, Pswd, [To], "Alert ABC", Body, False)
+            From = "night.desk@Hotmail.COM" : [To] = "second@example.org" : Body = "XYZ halted"
+            Kept.SendEmail(From, Pswd, [To], "Alert XYZ", Body, False)
             Dim Saved As String() = Directory.GetFiles(Folder).OrderBy(Function(f) f).Select(Function(f) File.ReadAllText(f)).ToArray()
             Assert.Equal(2, Saved.Length)
-            For Each Expected In {({"desk.alerts@gmail.com", "Alert ABC", "ABC broke 1.25"}), ({"night.desk@Hotmail.COM", "Alert XYZ", "XYZ halted"})}
+            For Each Expected In {({"desk.alerts@gmail.com", "Alert ABC", "ABC broke 1.25", "first"}), ({"night.desk@Hotmail.COM", "Alert XYZ", "XYZ halted", "second"})}
                 Dim Mail As String = Saved.Single(Function(m) m.Contains("Subject: " & Expected(1)))
-                For Each Part In {"X-StandIn-Login: " & Expected(0), "From: " & Expected(0), "To: trader@example.com", vbCrLf & Expected(2)}
+                For Each Part In {"X-StandIn-Login: " & Expected(0), "From: " & Expected(0), "X-StandIn-Rcpt-To: <" & Expected(3) & "@example.org>", "To: " & Expected(3) & "@example.org", vbCrLf & Expected(2)}
                     Assert.True(Mail.Contains(Part & vbCrLf), Part & " is not in" & vbCrLf & Mail)
                 Next
             Next
