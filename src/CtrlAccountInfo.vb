@@ -13,8 +13,8 @@ Public Class CtrlAccountInfo
         pi.SetValue(dgv, setting, Nothing)
     End Sub
     ''' <summary>
-    ''' The row of the last mouse press on either grid, read by the Buy and Sell menu handlers. It
-    ''' stays 0 until the first press, and a header press makes it negative.
+    ''' The row of the last mouse press on the holdings grid, read by the Buy and Sell menu handlers.
+    ''' It stays 0 until the first press, and a header press makes it negative.
     ''' </summary>
     Private RowClicked As Integer
     Public _oldSortOrder As SortOrder
@@ -114,11 +114,10 @@ Public Class CtrlAccountInfo
     Private Sub dgvOrderStatus_CellMouseClick(sender As Object, e As DataGridViewCellMouseEventArgs) _
         Handles dgvOrderStatus.CellMouseClick
         Dim CurrentRow As DataGridViewRow
-        ' A negative value means a header click.
-        RowClicked = e.RowIndex
+        ' A negative row or column index means a header click.
         Dim xColumn As Integer = e.ColumnIndex
 
-        If RowClicked < 0 Then Return
+        If e.RowIndex < 0 OrElse xColumn < 0 Then Return
 
         CurrentRow = dgvOrderStatus.Rows(e.RowIndex)
 
@@ -348,7 +347,7 @@ ExitSub:
     Private Sub DgvHolding_CellMouseDown(sender As Object, e As DataGridViewCellMouseEventArgs) _
         Handles dgvOrderStatus.CellMouseDown, DgvHolding.CellMouseDown
 
-        RowClicked = e.RowIndex
+        If sender Is DgvHolding Then RowClicked = e.RowIndex
         ' Only a left press on a data row arms a drag. Header presses have a row index of -1.
         If e.RowIndex >= 0 Then
             If e.Button = MouseButtons.Left Then

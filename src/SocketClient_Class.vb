@@ -98,11 +98,11 @@ Public Class SocketClient_Class
         Try
             ErrorMsgSent = False
             If ClientSocket IsNot Nothing Then
-                ' "Exit" is sent only while still connected, before the shutdown.
+                ' "Exit" is sent, and the link shut down, only while still connected; Close always runs.
                 If IsConnected Then
                     SendMsgToServer("Exit")
+                    ClientSocket.Shutdown(SocketShutdown.Both)
                 End If
-                ClientSocket.Shutdown(SocketShutdown.Both)
                 ClientSocket.Close()
                 ClientSocket = Nothing
             End If
@@ -132,7 +132,9 @@ Public Class SocketClient_Class
         Dim sRcvList() As String
         Dim i As Integer
         Dim Max_Loop As Integer = 1
-        ' The loop ends once CloseSockets sets ClientSocket to Nothing or the link drops.
+        Dim Utf8 As Decoder = Encoding.UTF8.GetDecoder()
+        ' The loop ends once CloseSockets sets ClientSocket to Nothing, the link drops, or a close
+        ' makes Receive return 0, which is reported as an error.
         While IsConnected
             Threading.Thread.Sleep(1)
             ' Each read takes at most 16383 bytes.
@@ -140,7 +142,11 @@ Public Class SocketClient_Class
 
             Try
                 ByteReceived = MySocket.Receive(ByteData)
-                sdata &= Encoding.UTF8.GetString(ByteData, 0, ByteReceived)
+                If ByteReceived = 0 Then
+                    ProcessSocketError("sub ReciveRTMsg|The connection was closed.")
+                    Exit While
+                End If
+                sdata &= DecodeChunk(Utf8, ByteData, ByteReceived)
                 If InStrRev(sdata, EndOfMsg_Rcv) > 0 Then
                     sRcvList = Split(sdata, EndOfMsg_Rcv)
                     If InStr(sdata, "SecList_") > 0 Then

@@ -24,7 +24,7 @@ Public Class SocketServerClass
     Public SvrListenSocket As System.Net.Sockets.Socket
     Public SvrListenThread As System.Threading.Thread
     Public Done_Svr As New System.Threading.ManualResetEvent(False)
-    Public stateList As New Hashtable
+    Public stateList As Hashtable = Hashtable.Synchronized(New Hashtable)
 
     '收到资料时用以通知主程式
     Public Event GetMessage(ByVal Msg As String)
@@ -43,6 +43,7 @@ Public Class SocketServerClass
         Me.SvrListenSocket.Bind(LocalEndPoint)
         '侦听（Listen）来自客户端的联结请求
         Me.SvrListenSocket.Listen(Me.MaxClientNum)
+        Me.ListenSocketIsQuit = False
 
         '建立接受线程
         Me.SvrListenThread = New Thread(New ThreadStart(AddressOf Me.ListenThread))
@@ -51,7 +52,7 @@ Public Class SocketServerClass
 
     End Sub
     Private Sub ListenThread()
-        While True
+        While Not Me.ListenSocketIsQuit
             Me.Done_Svr.Reset()
             '开始接受来自侦听器的异步联结
             Me.SvrListenSocket.BeginAccept(New AsyncCallback(AddressOf AcceptCallback), Me.SvrListenSocket)
@@ -63,6 +64,9 @@ Public Class SocketServerClass
 
     Private Sub AcceptCallback(ByVal ar As System.IAsyncResult)
         Dim state As StateObject = New StateObject()
+        ' Once CloseAllSockets has closed the listening socket, the waiting accept ends here and
+        ' ListenThread stops.
+        If Me.ListenSocketIsQuit Then Me.Done_Svr.Set() : Exit Sub
         Dim s As System.Net.Sockets.Socket = CType(ar.AsyncState, Socket)
         Dim handler As Socket = s.EndAccept(ar)
         Dim user_Host As String = handler.RemoteEndPoint.ToString
@@ -84,9 +88,9 @@ Public Class SocketServerClass
 
     ' 当收到客户端传来的资料时进入此回呼函式
     Private Sub ReadCallback(ByVal ar As IAsyncResult)
+        Dim state As StateObject = CType(ar.AsyncState, StateObject)
         Try
             Dim strContent As String
-            Dim state As StateObject = CType(ar.AsyncState, StateObject)
             Dim handler As Socket = state.workSocket
             If handler Is Nothing Then Exit Sub
             If Not handler.Connected Then Exit Sub
@@ -95,7 +99,7 @@ Public Class SocketServerClass
             If BytesRead > 0 Then
                 '工作串流内容加上本次读到的资料
 
-                strContent = Encoding.UTF8.GetString(state.buffer, 0, BytesRead)
+                strContent = FileAndString.DecodeChunk(state.decoder, state.buffer, BytesRead)
                 state.sb &= strContent
                 ' 检查是否读到完整的Command
                 If InStrRev(state.sb, Me.EndOfMsg_Rcv) > 0 Then
@@ -119,13 +123,18 @@ Public Class SocketServerClass
                 '如果 BytesRead=0 表示客户端已断线
                 Me.LinkedClientNum -= 1
                 RaiseEvent ClientDisconnected(state.user_Host, Me.LinkedClientNum)
+                ProcessSocketDisconnect(state.user_Host)
             Else
                 Me.LinkedClientNum -= 1
                 RaiseEvent ClientDisconnected(state.user_Host, Me.LinkedClientNum)
             End If
 
         Catch ex As Exception
+            ' A reset link makes EndReceive throw: the client is gone as with BytesRead=0.
             If InStr(ex.Message, "Thread") <= 0 Then
+                Me.LinkedClientNum -= 1
+                RaiseEvent ClientDisconnected(state.user_Host, Me.LinkedClientNum)
+                ProcessSocketDisconnect(state.user_Host)
             End If
         End Try
     End Sub
@@ -210,8 +219,8 @@ Public Class SocketServerClass
         If sck IsNot Nothing Then
             If sck.Connected Then
                 sck.Shutdown(SocketShutdown.Both)
-                sck.Close()
             End If
+            sck.Close()
             sck = Nothing
             state = Nothing
         End If
@@ -228,26 +237,27 @@ Public Class SocketServerClass
 
             Dim state As StateObject
             Dim sck As System.Net.Sockets.Socket
-            For Each user As String In Me.stateList.Keys
+            For Each user As String In New ArrayList(Me.stateList.Keys)
                 state = CType(Me.stateList(user), StateObject)
                 sck = state.workSocket
                 If sck IsNot Nothing Then
                     If sck.Connected Then
                         sck.Shutdown(SocketShutdown.Both)
-                        sck.Close()
-                        sck = Nothing
-                        state = Nothing
                     End If
+                    sck.Close()
+                    sck = Nothing
+                    state = Nothing
                 End If
             Next
             Me.stateList.Clear()
 
             ' 关闭服务端端listen socket
             If SvrListenSocket IsNot Nothing Then
+                ListenSocketIsQuit = True
                 If SvrListenSocket.Connected Then
                     SvrListenSocket.Shutdown(SocketShutdown.Both)
-                    SvrListenSocket.Close()
                 End If
+                SvrListenSocket.Close()
             End If
 
             SvrListenThread = Nothing    ' 结束侦听
@@ -292,7 +302,7 @@ Public Class SocketServerClass
         If Me.stateList.Count <= 0 Then
             Exit Sub
         End If
-        For Each user In Me.stateList.Keys
+        For Each user In New ArrayList(Me.stateList.Keys)
             SendMsgToClient(user, msgSend)
         Next
 
@@ -303,5 +313,6 @@ Public Class StateObject
     Public Const BufferSize As Integer = 4096
     Public buffer(BufferSize - 1) As Byte
     Public sb As String = ""
+    Public decoder As Decoder = Encoding.UTF8.GetDecoder()
     Public user_Host As String
 End Class

@@ -29,7 +29,7 @@ Public Class SocketServer_Class
     Public SvrListenSocket As Socket
     Public SvrListenThread As Thread
     Public Done_Svr As New ManualResetEvent(False)
-    Public stateList As New Hashtable
+    Public stateList As Hashtable = Hashtable.Synchronized(New Hashtable)
 
     Public Sub StartListen()
 
@@ -38,6 +38,7 @@ Public Class SocketServer_Class
         Me.SvrListenSocket = New Socket(AddressFamily.InterNetwork, SocketType.Stream, ProtocolType.Tcp)
         Me.SvrListenSocket.Bind(local_ep)
         Me.SvrListenSocket.Listen(Me.MaxClientNum)
+        Me.ListenSocketIsQuit = False
 
         Me.SvrListenThread = New Thread(AddressOf Me.ListenThread)
         Me.SvrListenThread.IsBackground = True
@@ -80,11 +81,12 @@ Public Class SocketServer_Class
 
             End While
 
-            Me.SvrListenSocket.Shutdown(SocketShutdown.Both)
+            If Me.SvrListenSocket.Connected Then Me.SvrListenSocket.Shutdown(SocketShutdown.Both)
             Me.SvrListenSocket.Close()
 
         Catch ex As Exception
-            MessageBox.Show("sub ListenThread:" & Chr(13) & Chr(10) & ex.ToString)
+            ' Accept throws when CloseAllSockets closes the listening socket; that is no error.
+            If Not Me.ListenSocketIsQuit Then MessageBox.Show("sub ListenThread:" & Chr(13) & Chr(10) & ex.ToString)
         End Try
 
     End Sub
@@ -95,6 +97,7 @@ Public Class SocketServer_Class
             Dim bytes(1024 * 8 - 1) As Byte  ' 8 KB
             Dim bytesRec As Integer
             Dim msgArr() As String
+            Dim dec As Decoder = Me.MsgEncoding.GetDecoder()
 
             While (sData.IsConnected And Not Me.ListenSocketIsQuit)
                 Thread.Sleep(1)
@@ -102,7 +105,7 @@ Public Class SocketServer_Class
                 If bytesRec = 0 Then
                     Exit While
                 End If
-                data = Me.MsgEncoding.GetString(bytes, 0, bytesRec)
+                data = FileAndString.DecodeChunk(dec, bytes, bytesRec)
 
                 sData.Sb &= data
 
@@ -152,7 +155,8 @@ Public Class SocketServer_Class
         Catch ex As Exception
             Dim st As String = ex.Message
 
-            MessageBox.Show(msgRcv & Chr(13) & Chr(10) & ex.Message)
+            ' A disconnect completes the queue, which ends Take.
+            If Not sData.InQuiting Then MessageBox.Show(msgRcv & Chr(13) & Chr(10) & ex.Message)
         End Try
 
     End Sub
@@ -209,13 +213,13 @@ Public Class SocketServer_Class
     Public Sub ProcessSocketDisconnect(user_Host As String)
         Try
 
-            Me.LinkedClientNum -= 1
-
-            RaiseEvent ClientDisconnected(user_Host, Me.LinkedClientNum)
-
             If Not Me.stateList.ContainsKey(user_Host) Then
                 Exit Sub
             End If
+
+            Me.LinkedClientNum -= 1
+
+            RaiseEvent ClientDisconnected(user_Host, Me.LinkedClientNum)
 
             Dim cSocketData As SocketData
             Dim cSocket As Socket
@@ -232,8 +236,8 @@ Public Class SocketServer_Class
                 If Not cSocket Is Nothing Then
                     If cSocket.Connected Then
                         cSocket.Shutdown(SocketShutdown.Both)
-                        cSocket.Close()
                     End If
+                    cSocket.Close()
                     cSocket = Nothing
                 End If
 
@@ -249,8 +253,13 @@ Public Class SocketServer_Class
                     If .ProcessThread IsNot Nothing Then
                         .ProcessThread = Nothing
                     End If
+
+                    ' The process and send threads wait in Take; completing the queues ends them.
+                    .msgQ_Rcv.CompleteAdding()
+                    .msgQ_Send.CompleteAdding()
                 End With
 
+                Me.stateList.Remove(user_Host)
                 cSocketData = Nothing
 
             End If
@@ -266,7 +275,7 @@ Public Class SocketServer_Class
             SendMsgToAllClient(Me.MyHostName & Me.CommandSeprator & "Exit")
 
 
-            For Each strKey As String In Me.stateList.Keys
+            For Each strKey As String In New ArrayList(Me.stateList.Keys)
                 Dim sData As SocketData = CType(Me.stateList(strKey), SocketData)
                 Me.ProcessSocketDisconnect(sData.user_Host)
             Next
@@ -275,12 +284,13 @@ Public Class SocketServer_Class
 
 
             If Not Me.SvrListenSocket Is Nothing Then
+                Me.ListenSocketIsQuit = True
                 If Me.SvrListenSocket.Connected Then
 
                     Me.SvrListenSocket.Shutdown(SocketShutdown.Both)
-                    Me.SvrListenSocket.Close()
 
                 End If
+                Me.SvrListenSocket.Close()
             End If
 
             Me.SvrListenThread = Nothing
@@ -299,7 +309,7 @@ Public Class SocketServer_Class
             Exit Sub
         End If
 
-        For Each key In Me.stateList.Keys
+        For Each key In New ArrayList(Me.stateList.Keys)
             Me.SendMsgToClient(key, msgSend)
         Next
 

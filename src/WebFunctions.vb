@@ -55,9 +55,10 @@ Module WebFunctions
     Public Function GetHttpResponse(ByRef hRqst As HttpWebRequest, ByRef NotLogInMsg As String, EnCodingType As System.Text.Encoding) As String
         Dim m_Response_Content As String = ""
         Dim m_Response_Stream As Stream
+        Dim myResponse As HttpWebResponse = Nothing
 
         Try
-            Dim myResponse As HttpWebResponse = hRqst.GetResponse()
+            myResponse = hRqst.GetResponse()
             m_Response_Stream = myResponse.GetResponseStream()
 
             If myResponse.ContentEncoding.ToLower.Contains("gzip") Then
@@ -82,6 +83,8 @@ Module WebFunctions
             Return m_Response_Content
 
         Catch ex As Exception
+            ' Closing the response closes its stream too.
+            If myResponse IsNot Nothing Then myResponse.Close()
             MessageBox.Show(ex.Message)
             Return ""
         End Try

@@ -114,6 +114,10 @@ Public Class CtrlAccountInfoTests
         OpenMenu(View.dgvOrderStatus)
         View.ToolStripCancelOrder.PerformClick()
         View.CxtMenuOrderStatus.Close()
+        ' A row header click (column -1), as the grid of .NET reports it when row headers are shown; Mono's grid
+        ' does not raise it, so the handler is called as the grid would.
+        GetType(CtrlAccountInfo).GetMethod("dgvOrderStatus_CellMouseClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(View,
+            {View.dgvOrderStatus, New DataGridViewCellMouseEventArgs(-1, 1, 1, 1, New MouseEventArgs(MouseButtons.Left, 1, 1, 1, 0))})
         Assert.Equal({"Cancel,C2,B2,US.XYZ,,,Buy,Limit,GTC,12.5,100,40,60,10:02,PartFilled,2027-01-15,Dip",
                       "Cancel,M1,A1,CA.ABC.V,,,Sell,Limit,Day,1.40,500,0,500,09:31,Open,2026-12-15,Target"}, Placed)
     End Sub
@@ -129,8 +133,8 @@ Public Class CtrlAccountInfoTests
         Assert.Equal({Expected, Expected}, Placed)
     End Sub
 
-    ''' <summary>Opens the holdings menu on the row pressed last and clicks Buy or Sell, answering the quantity box.</summary>
-    Private Function BuyOrSell(Item As ToolStripMenuItem, Row As Integer, Answer As String) As String
+    ''' <summary>Presses a holdings row (none: the menu opens below the rows), opens the holdings menu and clicks Buy or Sell, answering the quantity box.</summary>
+    Private Function BuyOrSell(Item As ToolStripMenuItem, Row As Integer?, Answer As String) As String
         Dim Asked As String = Nothing
         Dim Answerer As New Timer With {.Interval = 100}
         AddHandler Answerer.Tick,
@@ -145,7 +149,7 @@ Public Class CtrlAccountInfoTests
                     Exit For
                 Next
             End Sub
-        Mouse(View.DgvHolding, "CellMouseDown", "ColSymbol", Row, MouseButtons.Right)
+        If Row.HasValue Then Mouse(View.DgvHolding, "CellMouseDown", "ColSymbol", Row.Value, MouseButtons.Right)
         OpenMenu(View.DgvHolding)
         Answerer.Start()
         Item.PerformClick()
@@ -161,6 +165,10 @@ Public Class CtrlAccountInfoTests
         Assert.Equal({"New,M1,,CA.DEF.TO,CA,,Buy,,,3.10,300,0,300,,,,", "New,C2,,US.XYZ,US,,Sell,,,8.40,150,0,150,,,,"}, Placed)
         BuyOrSell(View.SellToolStripMenuItem, 0, "")
         BuyOrSell(View.BuyToolStripMenuItem, 0, "0")
+        ' A press on an order row does not change the holdings row that the menu acts on.
+        Mouse(View.dgvOrderStatus, "CellMouseDown", "ColOrderSymbol", 1)
+        Mouse(View.dgvOrderStatus, "CellMouseClick", "ColOrderSymbol", 1)
+        Assert.Equal("1000", BuyOrSell(View.BuyToolStripMenuItem, Nothing, ""))
         Assert.Equal(2, Placed.Count)
     End Sub
 

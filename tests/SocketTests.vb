@@ -62,11 +62,44 @@ Friend Module SocketTestHelp
         Client.CloseSockets()
         Assert.Equal(Host & "||Exit", NextOf(Events))
         Assert.Equal("disconnected 0", NextOf(Events))
+        Thread.Sleep(200)
+        Assert.Empty(CType(Server.stateList, Hashtable))
     End Sub
 
     Friend Sub Close(Client As SocketClient_Class)
         Client.DoExit = True
         Client.CloseSockets()
+    End Sub
+
+    ''' <summary>
+    ''' A plain socket connects to a server from LocalPort and sends a message whose "€" reaches the
+    ''' server in two reads; the server must hand it on whole.
+    ''' </summary>
+    Friend Function RawConnect(Server As Object, Events As BlockingCollection(Of String), LocalPort As Integer) As Socket
+        Dim Raw As New Socket(AddressFamily.InterNetwork, SocketType.Stream, ProtocolType.Tcp)
+        Raw.SetSocketOption(SocketOptionLevel.Socket, SocketOptionName.ReuseAddress, True)
+        Raw.Bind(New IPEndPoint(IPAddress.Loopback, LocalPort))
+        Raw.Connect(IPAddress.Loopback, Server.MyPort)
+        Assert.Equal("connected 1", NextOf(Events))
+        Dim Bytes As Byte() = Encoding.UTF8.GetBytes("price €1<EOF Msg>")
+        Raw.Send(Bytes, 7, SocketFlags.None)
+        Thread.Sleep(200)
+        Raw.Send(Bytes, 7, Bytes.Length - 7, SocketFlags.None)
+        Assert.Equal("127.0.0.1:" & LocalPort & "||price €1", NextOf(Events))
+        Return Raw
+    End Function
+
+    Friend Sub Reset(Raw As Socket)
+        Raw.LingerState = New LingerOption(True, 0)
+        Raw.Close()
+    End Sub
+
+    ''' <summary>After CloseAllSockets a server's port takes no client, and StartListen opens it again.</summary>
+    Friend Sub AssertClosedThenListensAgain(Server As Object, Events As BlockingCollection(Of String), Got As BlockingCollection(Of String))
+        Assert.ThrowsAny(Of SocketException)(Sub() Call New TcpClient().Connect(IPAddress.Loopback, Server.MyPort))
+        Server.StartListen()
+        Close(Connect(Server.MyPort, Got))
+        Assert.Contains(Events, Function(e) e.StartsWith("connected"))
     End Sub
 End Module
 
@@ -76,16 +109,22 @@ Public Class SocketClientTests
         Dim Listener As New TcpListener(IPAddress.Loopback, FreePort())
         Listener.Start()
         Dim Got As New BlockingCollection(Of String)
+        Dim Errors As New BlockingCollection(Of String)
         Dim Client As SocketClient_Class = Connect(CType(Listener.LocalEndpoint, IPEndPoint).Port, Got)
+        AddHandler Client.SocketError, Sub(Msg) Errors.Add(Msg)
         Using Peer As Socket = Listener.AcceptSocket()
-            Peer.Send(Encoding.UTF8.GetBytes("0,split in"))
+            ' The "€" (3 bytes) is split between the two sends.
+            Dim Bytes As Byte() = Encoding.UTF8.GetBytes("0,split in €two<EOF Msg>0,a<EOF Msg>0,b<EOF Msg>0,c")
+            Peer.Send(Bytes, 12, SocketFlags.None)
             Thread.Sleep(200)
             Assert.Equal(0, Got.Count)
-            Peer.Send(Encoding.UTF8.GetBytes(" two<EOF Msg>0,a<EOF Msg>0,b<EOF Msg>0,c"))
-            Assert.Equal({"0,split in two", "0,a", "0,b"}, {NextOf(Got), NextOf(Got), NextOf(Got)})
+            Peer.Send(Bytes, 12, Bytes.Length - 12, SocketFlags.None)
+            Assert.Equal({"0,split in €two", "0,a", "0,b"}, {NextOf(Got), NextOf(Got), NextOf(Got)})
             Thread.Sleep(200)
             Assert.Equal(0, Got.Count)
         End Using
+        ' The server's plain close is reported.
+        NextOf(Errors)
         Close(Client)
         Listener.Stop()
     End Sub
@@ -139,6 +178,26 @@ Public Class SocketServerThreadTests
         Assert.Equal("disconnected 0", NextOf(Events))
         Assert.Empty(Server.stateList)
         Close(Client)
+        AssertClosedThenListensAgain(Server, Events, Got)
+    End Sub
+
+    <Fact>
+    Public Sub DisconnectEndsTheClientsThreadsAndEntry()
+        Dim LocalPort As Integer = FreePort()
+        ' The second round comes from the same endpoint as the first.
+        For Round As Integer = 1 To 2
+            Dim Raw As Socket = RawConnect(Server, Events, LocalPort)
+            Dim Data As SocketData = Server.stateList.Values.Cast(Of SocketData).Single()
+            Dim Threads As Thread() = {Data.RcvThread, Data.SendThread, Data.ProcessThread}
+            Reset(Raw)
+            Assert.Equal("disconnected 0", NextOf(Events))
+            Assert.True(Threads.All(Function(t) t.Join(3000)))
+            Assert.Empty(Server.stateList)
+        Next
+        Server.CloseAllSockets()
+        Thread.Sleep(200)
+        Assert.Equal(0, Events.Count)
+        Assert.Equal(0, Server.LinkedClientNum)
     End Sub
 End Class
 
@@ -187,5 +246,18 @@ Public Class SocketServerAsyncTests
         Assert.Empty(Server.stateList)
         Close(First)
         Close(Second)
+        AssertClosedThenListensAgain(Server, Events, Got)
+    End Sub
+
+    <Fact>
+    Public Sub ResetRaisesDisconnectAndFreesTheEntry()
+        Dim LocalPort As Integer = FreePort()
+        ' The second round comes from the same endpoint as the first.
+        For Round As Integer = 1 To 2
+            Reset(RawConnect(Server, Events, LocalPort))
+            Assert.Equal("disconnected 0", NextOf(Events))
+            Thread.Sleep(200)
+            Assert.Empty(Server.stateList)
+        Next
     End Sub
 End Class
