@@ -37,7 +37,7 @@ Public Class SocketServerClass
     End Sub
 
     Public Sub StartListen()
-        Dim LocalEndPoint As New System.Net.IPEndPoint(Me.MyIp, Integer.Parse(Me.MyPort.ToString))
+        Dim LocalEndPoint As New System.Net.IPEndPoint(Me.MyIp, Me.MyPort)
         Me.SvrListenSocket = New System.Net.Sockets.Socket(System.Net.Sockets.AddressFamily.InterNetwork, System.Net.Sockets.SocketType.Stream, System.Net.Sockets.ProtocolType.Tcp)
         '将侦听 Socket 绑定到本地 EndPoint
         Me.SvrListenSocket.Bind(LocalEndPoint)
@@ -79,7 +79,7 @@ Public Class SocketServerClass
         '继续侦听来自远程客户的连接 
         Me.Done_Svr.Set()
 
-        handler.BeginReceive(state.buffer, 0, StateObject.BufferSize, 0, AddressOf Me.ReadCallback, state)
+        handler.BeginReceive(state.buffer, 0, StateObject.BufferSize, SocketFlags.None, AddressOf Me.ReadCallback, state)
 
     End Sub
     Private Sub ClientReceive(ByRef ClientSocket As Socket, ByRef state As StateObject)
@@ -116,7 +116,7 @@ Public Class SocketServerClass
                 End If
                 ' 继续读取Client的下一个命令
                 If handler IsNot Nothing Then
-                    If handler.Connected Then handler.BeginReceive(state.buffer, 0, StateObject.BufferSize, 0, AddressOf Me.ReadCallback, state)
+                    If handler.Connected Then handler.BeginReceive(state.buffer, 0, StateObject.BufferSize, SocketFlags.None, AddressOf Me.ReadCallback, state)
                 End If
 
             ElseIf BytesRead = 0 Then
@@ -194,7 +194,7 @@ Public Class SocketServerClass
                                 msgSendCommand = "0," & msgSendCommand  '0 表示未壓縮的命令
                             End If
                             Dim byteSend As Byte() = Encoding.UTF8.GetBytes(msgSendCommand & Me.EndOfMsg_Send)
-                            sendingSocket.BeginSend(byteSend, 0, byteSend.Length, 0, AddressOf SendCallBack, sendingSocket)
+                            sendingSocket.BeginSend(byteSend, 0, byteSend.Length, SocketFlags.None, AddressOf SendCallBack, sendingSocket)
                         End If
                     End If
                 Catch ex As Exception
@@ -287,7 +287,7 @@ Public Class SocketServerClass
                     msgSend = "0," & msgSend
                 End If
                 Dim byteSend As Byte() = Encoding.UTF8.GetBytes(msgSend & Me.EndOfMsg_Send)
-                sck.BeginSend(byteSend, 0, byteSend.Length, 0, AddressOf SendCallBack, sck)
+                sck.BeginSend(byteSend, 0, byteSend.Length, SocketFlags.None, AddressOf SendCallBack, sck)
 
             End If
         Catch ex As Exception

@@ -33,7 +33,7 @@ Public Class SocketServer_Class
 
     Public Sub StartListen()
 
-        Dim local_ep As New IPEndPoint(Me.MyIp, Integer.Parse(Me.MyPort.ToString))
+        Dim local_ep As New IPEndPoint(Me.MyIp, Me.MyPort)
 
         Me.SvrListenSocket = New Socket(AddressFamily.InterNetwork, SocketType.Stream, ProtocolType.Tcp)
         Me.SvrListenSocket.Bind(local_ep)
@@ -86,7 +86,7 @@ Public Class SocketServer_Class
 
         Catch ex As Exception
             ' Accept throws when CloseAllSockets closes the listening socket; that is no error.
-            If Not Me.ListenSocketIsQuit Then MessageBox.Show("sub ListenThread:" & Chr(13) & Chr(10) & ex.ToString)
+            If Not Me.ListenSocketIsQuit Then MessageBox.Show("sub ListenThread:" & vbCrLf & ex.ToString)
         End Try
 
     End Sub
@@ -156,7 +156,7 @@ Public Class SocketServer_Class
             Dim st As String = ex.Message
 
             ' A disconnect completes the queue, which ends Take.
-            If Not sData.InQuiting Then MessageBox.Show(msgRcv & Chr(13) & Chr(10) & ex.Message)
+            If Not sData.InQuiting Then MessageBox.Show(msgRcv & vbCrLf & ex.Message)
         End Try
 
     End Sub
@@ -296,7 +296,7 @@ Public Class SocketServer_Class
             Me.SvrListenThread = Nothing
 
         Catch ex As Exception
-            MessageBox.Show("sub closeSockets " & Chr(13) & Chr(10) & ex.ToString)
+            MessageBox.Show("sub closeSockets " & vbCrLf & ex.ToString)
         End Try
 
 
