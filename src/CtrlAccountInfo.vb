@@ -115,9 +115,7 @@ Public Class CtrlAccountInfo
         Handles dgvOrderStatus.CellMouseClick
         Dim CurrentRow As DataGridViewRow
         ' A negative row or column index means a header click.
-        Dim xColumn As Integer = e.ColumnIndex
-
-        If e.RowIndex < 0 OrElse xColumn < 0 Then Return
+        If e.RowIndex < 0 OrElse e.ColumnIndex < 0 Then Return
 
         CurrentRow = dgvOrderStatus.Rows(e.RowIndex)
 

@@ -131,7 +131,6 @@ Public Class SocketClient_Class
         Dim sdata As String = ""
         Dim sRcvList() As String
         Dim i As Integer
-        Dim Max_Loop As Integer = 1
         Dim Utf8 As Decoder = Encoding.UTF8.GetDecoder()
         ' The loop ends once CloseSockets sets ClientSocket to Nothing, the link drops, or a close
         ' makes Receive return 0, which is reported as an error.
@@ -149,9 +148,6 @@ Public Class SocketClient_Class
                 sdata &= DecodeChunk(Utf8, ByteData, ByteReceived)
                 If InStrRev(sdata, EndOfMsg_Rcv) > 0 Then
                     sRcvList = Split(sdata, EndOfMsg_Rcv)
-                    If InStr(sdata, "SecList_") > 0 Then
-                        Max_Loop = 1
-                    End If
                     ' The last split piece is the unfinished tail and is kept for the next
                     ' Receive. For "a<EOF Msg>b<EOF Msg>c", a and b are raised and "c" waits for
                     ' more data.
@@ -167,7 +163,6 @@ Public Class SocketClient_Class
                 End If
 
             Catch ex As Exception
-                Max_Loop = 1
                 ProcessSocketError("sub ReciveRTMsg|" & ex.Message)
             End Try
 
@@ -179,9 +174,8 @@ Public Class SocketClient_Class
             If IsConnected Then
                 If msg.Length > 0 Then
                     Dim sendBytes As Byte()
-                    Dim bytesSent As Integer
                     sendBytes = Encoding.UTF8.GetBytes(msg & EndOfMsg_Send)
-                    bytesSent = ClientSocket.Send(sendBytes)
+                    ClientSocket.Send(sendBytes)
                 End If
             End If
 
@@ -194,7 +188,7 @@ Public Class SocketClient_Class
     Public Sub ProcessRTMsg()
         While IsConnected
             If MsgQ_Rcv.Count > 0 Then
-                Dim NewRTMsg As String = MsgQ_Rcv.Take()
+                MsgQ_Rcv.Take()
 
             End If
         End While
@@ -208,9 +202,8 @@ Public Class SocketClient_Class
                 Dim msg As String = MsgQ_Send.Take()
                 If msg.Length > 0 Then
                     Dim sendBytes As Byte()
-                    Dim bytesSent As Integer
                     sendBytes = Encoding.UTF8.GetBytes(msg & EndOfMsg_Send)
-                    bytesSent = ClientSocket.Send(sendBytes)
+                    ClientSocket.Send(sendBytes)
                 End If
             End While
         Catch ex As Exception

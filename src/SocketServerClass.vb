@@ -161,7 +161,6 @@ Public Class SocketServerClass
                 End If
             End While
         Catch ex As Exception
-            Dim ErrMsg As String = ex.Message
             MessageBox.Show(msgReceived & vbCrLf & ex.Message)
         End Try
 

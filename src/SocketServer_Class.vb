@@ -131,7 +131,6 @@ Public Class SocketServer_Class
         Catch ex As Exception
             If InStr(ex.Message, "Thread") <= 0 Then
 
-                Dim str As String = ex.ToString
                 If Not sData.InQuiting Then
                     ProcessSocketDisconnect(sData.user_Host)
                 End If
@@ -153,8 +152,6 @@ Public Class SocketServer_Class
             End While
 
         Catch ex As Exception
-            Dim st As String = ex.Message
-
             ' A disconnect completes the queue, which ends Take.
             If Not sData.InQuiting Then MessageBox.Show(msgRcv & vbCrLf & ex.Message)
         End Try
