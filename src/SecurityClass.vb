@@ -39,7 +39,6 @@ Public Class SecurityClass
         L2Active_ByPrice = False
 
         MinXVolAlerted = False
-        MinXVolAlerted = False
         L1.Volume = 0
     End Sub
 

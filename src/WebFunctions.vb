@@ -13,9 +13,9 @@ Module WebFunctions
         For i = 0 To MyCookieCollection.Count - 1
             MyCookie = MyCookieCollection.Item(i)
             If i = 0 Then
-                strResult = MyCookie.Name & "=" & MyCookie.Value.ToString()
+                strResult = MyCookie.Name & "=" & MyCookie.Value
             Else
-                strResult = strResult & "; " & MyCookie.Name & "=" & MyCookie.Value.ToString()
+                strResult = strResult & "; " & MyCookie.Name & "=" & MyCookie.Value
             End If
         Next
 
