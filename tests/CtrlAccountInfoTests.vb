@@ -1,8 +1,8 @@
 Imports System.Reflection
 
 ''' <summary>
-''' The account view's jobs, run on a shown CtrlAccountInfo bound to MySortableBindingList lists as a
-''' host binds it. Grid events are raised through the grid's own On... methods.
+''' What the account view does, run on a shown CtrlAccountInfo bound to MySortableBindingList lists as
+''' a host binds it. Grid events are raised through the grid's own On... methods.
 ''' </summary>
 Public Class CtrlAccountInfoTests
     Implements IDisposable
